@@ -1,0 +1,1 @@
+<%@ page language="VB" autoeventwireup="false" codebehind="WebsiteInfoSocialNetworkview.aspx.vb" inherits="ASP.WebsiteInfoSocialNetworkview" %>
