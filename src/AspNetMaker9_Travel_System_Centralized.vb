@@ -191,6 +191,12 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Return 0
     End Function
 
+    ' A flag (bit) as the pages compare it: "1" where it is set, else "0"
+    Public Shared Function ew_FlagValue(ByVal value As Object) As String
+        If ew_SameStr(value, "1") OrElse ew_SameStr(value, "True") Then Return "1"
+        Return "0"
+    End Function
+
     Public Shared Function ew_CurrentDateTime() As DateTime
         Return DateTime.Now
     End Function

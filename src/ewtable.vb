@@ -74,6 +74,32 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             End Set
         End Property
 
+        Public ReadOnly Property AddUrl() As String
+            Get
+                Return TableVar & "add.aspx"
+            End Get
+        End Property
+
+        ' First record shown by the list page, kept for the session
+        Public Property StartRecordNumber() As Integer
+            Get
+                Return ew_ConvertToInt(SessionItem("start"))
+            End Get
+            Set(ByVal v As Integer)
+                SessionItem("start") = v
+            End Set
+        End Property
+
+        ' Records a list page, kept for the session (0 where none was chosen)
+        Public Property RecordsPerPage() As Integer
+            Get
+                Return ew_ConvertToInt(SessionItem("RecPerPage"))
+            End Get
+            Set(ByVal v As Integer)
+                SessionItem("RecPerPage") = v
+            End Set
+        End Property
+
         ' Filter of the master table row (where this table is a detail table)
         Public Overridable ReadOnly Property MasterFilter() As String
             Get
@@ -104,6 +130,15 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
                 Dim sOrderBy As String = If(ew_NotEmpty(SessionOrderBy), SessionOrderBy, SqlOrderBy)
                 If ew_NotEmpty(sOrderBy) Then sSql = sSql & " ORDER BY " & sOrderBy
                 Return sSql
+            End Get
+        End Property
+
+        ' Number of rows that SQL selects
+        Public ReadOnly Property SelectCountSQL() As String
+            Get
+                Dim sSql As String = SqlSelect
+                If ew_NotEmpty(CurrentFilter) Then sSql = sSql & " WHERE " & CurrentFilter
+                Return "SELECT COUNT(*) FROM (" & sSql & ") AS ew_Count"
             End Get
         End Property
 
@@ -170,6 +205,10 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
 
         ' The table object holds no reader of its own
         Public Sub Dispose()
+        End Sub
+
+        ' Recordset Selecting event
+        Public Overridable Sub Recordset_Selecting(ByRef filter As String)
         End Sub
 
         ' Row Selecting event

@@ -1,0 +1,1 @@
+<%@ page language="VB" autoeventwireup="true" codebehind="Applicationlist.aspx.vb" inherits="ASP.Applicationlist" %>

@@ -1,0 +1,1 @@
+<%@ page language="VB" autoeventwireup="true" codebehind="CompanyVideosTypelist.aspx.vb" inherits="ASP.CompanyVideosTypelist" %>
