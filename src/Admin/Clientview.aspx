@@ -1,0 +1,1 @@
+<%@ page language="VB" autoeventwireup="true" codebehind="Clientview.aspx.vb" inherits="ASP.Clientview" %>
