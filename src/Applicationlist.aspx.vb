@@ -197,16 +197,6 @@ Partial Public Class Applicationlist
             End Set
         End Property
 
-        ' Table object (Users)
-        Public Property Users() As cUsers
-            Get
-                Return ParentPage.Users
-            End Get
-            Set(ByVal v As cUsers)
-                ParentPage.Users = v
-            End Set
-        End Property
-
         '
         ' Page class constructor
         '
@@ -235,11 +225,6 @@ Partial Public Class Applicationlist
             ' Table object (ApplicationPhoto)
             If ApplicationPhoto Is Nothing Then
                 ApplicationPhoto = New cApplicationPhoto(Me)
-            End If
-
-            ' Table object (Users)
-            If Users Is Nothing Then
-                Users = New cUsers(Me)
             End If
 
             ' Table name (for backward compatibility)
@@ -321,9 +306,6 @@ Partial Public Class Applicationlist
 
             ' Close recordsets
             ApplicationPhoto.Dispose()
-
-            ' Close recordsets
-            Users.Dispose()
 
             ' Go to URL if specified
             If ew_NotEmpty(url) Then

@@ -197,6 +197,12 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Return "0"
     End Function
 
+    ' An empty value or a whole number
+    Public Shared Function ew_CheckInteger(ByVal value As String) As Boolean
+        Dim l As Long
+        Return ew_Empty(value) OrElse Long.TryParse(value.Trim(), l)
+    End Function
+
     Public Shared Function ew_CurrentDateTime() As DateTime
         Return DateTime.Now
     End Function

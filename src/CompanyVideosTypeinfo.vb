@@ -18,6 +18,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             TypeID = New cField(Me, "TypeID", EW_DATATYPE_NUMBER)
             TypeName = New cField(Me, "TypeName", EW_DATATYPE_STRING)
             Sort = New cField(Me, "Sort", EW_DATATYPE_NUMBER)
+            Sort.FldErrMsg = Language.Phrase("IncorrectInteger")
             Show = New cField(Me, "Show", EW_DATATYPE_BOOLEAN)
             KeyField = TypeID
         End Sub

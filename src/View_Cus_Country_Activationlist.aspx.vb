@@ -177,16 +177,6 @@ Partial Public Class View_Cus_Country_Activationlist
             End Set
         End Property
 
-        ' Table object (Users)
-        Public Property Users() As cUsers
-            Get
-                Return ParentPage.Users
-            End Get
-            Set(ByVal v As cUsers)
-                ParentPage.Users = v
-            End Set
-        End Property
-
         '
         ' Page class constructor
         '
@@ -205,11 +195,6 @@ Partial Public Class View_Cus_Country_Activationlist
             ' Table object (View_Cus_Country_Activation)
             If View_Cus_Country_Activation Is Nothing Then
                 View_Cus_Country_Activation = New cView_Cus_Country_Activation(Me)
-            End If
-
-            ' Table object (Users)
-            If Users Is Nothing Then
-                Users = New cUsers(Me)
             End If
 
             ' Table name (for backward compatibility)
@@ -285,9 +270,6 @@ Partial Public Class View_Cus_Country_Activationlist
 
             ' Close recordsets
             View_Cus_Country_Activation.Dispose()
-
-            ' Close recordsets
-            Users.Dispose()
 
             ' Go to URL if specified
             If ew_NotEmpty(url) Then

@@ -1,7 +1,6 @@
 <%@ Page Language="VB" CodeFile="CompanyVideosTypeadd.aspx.vb" Inherits="CompanyVideosTypeadd" Trace="False" CodePage="65001" MasterPageFile="masterpage.master" %>
 <asp:Content ID="Content1" ContentPlaceHolderID="Content" runat="server">
 <script language="JavaScript" type="text/javascript">
-<!--
 var CompanyVideosType_add = new EW_Page("CompanyVideosType_add");
 CompanyVideosType_add.PageID = "add"; // page id
  // extend page with ValidateForm function
@@ -35,7 +34,6 @@ CompanyVideosType_add.Form_CustomValidate =
 // -->
 </script>
 <script language="JavaScript" type="text/javascript">
-<!--
 <% If EW_CLIENT_VALIDATE Then %>
 CompanyVideosType_add.ValidateRequired = true; // uses JavaScript validation
 <% Else %>
@@ -58,6 +56,7 @@ var CurrentDataObjectName = "CompanyVideosType"
 <form name="fCompanyVideosTypeadd" id="fCompanyVideosTypeadd" action="CompanyVideosTypeadd.aspx" method="post" enctype="multipart/form-data" onsubmit="return CompanyVideosType_add.Submit(this);">
 <p>
 <input type="hidden" name="t" id="t" value="CompanyVideosType">
+<input type="hidden" name="a_add" id="a_add" value="A">
 </p>
 <div class="ewAddDiv"><!-- page* -->
 <div class="ewAdd"><!-- submit* -->
