@@ -237,6 +237,19 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Next
     End Sub
 
+    ' Looked-up value of a key (the query's parameter @id); the key itself where no row has it
+    Public Shared Function ew_LookupValue(ByVal sql As String, ByVal key As Object) As Object
+        Dim params As New OrderedDictionary()
+        params("id") = key
+        Try
+            Dim dr As SqlDataReader = Conn.GetTempDataReader(sql, params)
+            If dr.Read() Then Return dr(0)
+            Return key
+        Finally
+            Conn.CloseTempDataReader()
+        End Try
+    End Function
+
     Public Shared Function CurrentUserID() As Object
         Return ew_Session(EW_SESSION_USER_ID)
     End Function

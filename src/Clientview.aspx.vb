@@ -37,12 +37,6 @@ Partial Public Class Clientview
         Inherits AspNetMakerPage
         Implements IDisposable
 
-        ' Working variables of the lookup queries in RenderRow
-        Private drWrk As DbDataReader
-        Private sSqlWrk As String
-        Private sWhereWrk As String
-        Private sFilterWrk As String
-
         ' Page header / footer
         Public PageHeader As String = ""
         Public PageFooter As String = ""
@@ -344,21 +338,7 @@ Partial Public Class Clientview
 
                 ' RegisteredFromApplicationID
                 If ew_NotEmpty(Client.RegisteredFromApplicationID.CurrentValue) Then
-                    sFilterWrk = "[ApplicationID] = " & ew_AdjustSql(Client.RegisteredFromApplicationID.CurrentValue) & ""
-                    sSqlWrk = "SELECT [ApplicationName] FROM [dbo].[Application]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        Client.RegisteredFromApplicationID.ViewValue = drWrk("ApplicationName")
-                    Else
-                        Client.RegisteredFromApplicationID.ViewValue = Client.RegisteredFromApplicationID.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    Client.RegisteredFromApplicationID.ViewValue = ew_LookupValue("SELECT [ApplicationName] FROM [dbo].[Application] WHERE [ApplicationID] = @id", Client.RegisteredFromApplicationID.CurrentValue)
                 Else
                     Client.RegisteredFromApplicationID.ViewValue = DBNull.Value
                 End If
@@ -383,21 +363,7 @@ Partial Public Class Clientview
 
                 ' UserID
                 If ew_NotEmpty(Client.UserID.CurrentValue) Then
-                    sFilterWrk = "[UserID] = " & ew_AdjustSql(Client.UserID.CurrentValue) & ""
-                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        Client.UserID.ViewValue = drWrk("FullName")
-                    Else
-                        Client.UserID.ViewValue = Client.UserID.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    Client.UserID.ViewValue = ew_LookupValue("SELECT [FullName] FROM [dbo].[Users] WHERE [UserID] = @id", Client.UserID.CurrentValue)
                 Else
                     Client.UserID.ViewValue = DBNull.Value
                 End If
@@ -405,21 +371,7 @@ Partial Public Class Clientview
 
                 ' UserID_Add
                 If ew_NotEmpty(Client.UserID_Add.CurrentValue) Then
-                    sFilterWrk = "[UserID] = " & ew_AdjustSql(Client.UserID_Add.CurrentValue) & ""
-                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        Client.UserID_Add.ViewValue = drWrk("FullName")
-                    Else
-                        Client.UserID_Add.ViewValue = Client.UserID_Add.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    Client.UserID_Add.ViewValue = ew_LookupValue("SELECT [FullName] FROM [dbo].[Users] WHERE [UserID] = @id", Client.UserID_Add.CurrentValue)
                 Else
                     Client.UserID_Add.ViewValue = DBNull.Value
                 End If
@@ -432,21 +384,7 @@ Partial Public Class Clientview
 
                 ' UserID_Edit
                 If ew_NotEmpty(Client.UserID_Edit.CurrentValue) Then
-                    sFilterWrk = "[UserID] = " & ew_AdjustSql(Client.UserID_Edit.CurrentValue) & ""
-                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        Client.UserID_Edit.ViewValue = drWrk("FullName")
-                    Else
-                        Client.UserID_Edit.ViewValue = Client.UserID_Edit.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    Client.UserID_Edit.ViewValue = ew_LookupValue("SELECT [FullName] FROM [dbo].[Users] WHERE [UserID] = @id", Client.UserID_Edit.CurrentValue)
                 Else
                     Client.UserID_Edit.ViewValue = DBNull.Value
                 End If

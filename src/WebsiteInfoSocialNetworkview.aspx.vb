@@ -37,12 +37,6 @@ Partial Public Class WebsiteInfoSocialNetworkview
         Inherits AspNetMakerPage
         Implements IDisposable
 
-        ' Working variables of the lookup queries in RenderRow
-        Private drWrk As DbDataReader
-        Private sSqlWrk As String
-        Private sWhereWrk As String
-        Private sFilterWrk As String
-
         ' Page header / footer
         Public PageHeader As String = ""
         Public PageFooter As String = ""
@@ -354,21 +348,7 @@ Partial Public Class WebsiteInfoSocialNetworkview
 
                 ' UserID_Add
                 If ew_NotEmpty(WebsiteInfoSocialNetwork.UserID_Add.CurrentValue) Then
-                    sFilterWrk = "[UserID] = " & ew_AdjustSql(WebsiteInfoSocialNetwork.UserID_Add.CurrentValue) & ""
-                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        WebsiteInfoSocialNetwork.UserID_Add.ViewValue = drWrk("FullName")
-                    Else
-                        WebsiteInfoSocialNetwork.UserID_Add.ViewValue = WebsiteInfoSocialNetwork.UserID_Add.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    WebsiteInfoSocialNetwork.UserID_Add.ViewValue = ew_LookupValue("SELECT [FullName] FROM [dbo].[Users] WHERE [UserID] = @id", WebsiteInfoSocialNetwork.UserID_Add.CurrentValue)
                 Else
                     WebsiteInfoSocialNetwork.UserID_Add.ViewValue = DBNull.Value
                 End If
@@ -381,21 +361,7 @@ Partial Public Class WebsiteInfoSocialNetworkview
 
                 ' UserID_Edit
                 If ew_NotEmpty(WebsiteInfoSocialNetwork.UserID_Edit.CurrentValue) Then
-                    sFilterWrk = "[UserID] = " & ew_AdjustSql(WebsiteInfoSocialNetwork.UserID_Edit.CurrentValue) & ""
-                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
-                    sWhereWrk = ""
-                    If sFilterWrk <> "" Then
-                        If sWhereWrk <> "" Then sWhereWrk = sWhereWrk & " AND "
-                        sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
-                    End If
-                    If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                    drWrk = Conn.GetTempDataReader(sSqlWrk)
-                    If drWrk.Read() Then
-                        WebsiteInfoSocialNetwork.UserID_Edit.ViewValue = drWrk("FullName")
-                    Else
-                        WebsiteInfoSocialNetwork.UserID_Edit.ViewValue = WebsiteInfoSocialNetwork.UserID_Edit.CurrentValue
-                    End If
-                    Conn.CloseTempDataReader()
+                    WebsiteInfoSocialNetwork.UserID_Edit.ViewValue = ew_LookupValue("SELECT [FullName] FROM [dbo].[Users] WHERE [UserID] = @id", WebsiteInfoSocialNetwork.UserID_Edit.CurrentValue)
                 Else
                     WebsiteInfoSocialNetwork.UserID_Edit.ViewValue = DBNull.Value
                 End If
