@@ -123,6 +123,13 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             End Get
         End Property
 
+        ' Key of the current row as a query string parameter
+        Public ReadOnly Property KeyUrl() As String
+            Get
+                Return KeyField.FldName & "=" & HttpUtility.UrlEncode(Convert.ToString(KeyField.CurrentValue))
+            End Get
+        End Property
+
         Public ReadOnly Property SQL() As String
             Get
                 Dim sSql As String = SqlSelect

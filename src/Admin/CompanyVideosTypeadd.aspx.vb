@@ -34,116 +34,7 @@ Partial Public Class CompanyVideosTypeadd
     ' Page class
     '
     Public Class cCompanyVideosType_add
-        Inherits AspNetMakerPage
-        Implements IDisposable
-
-        ' Page header / footer
-        Public PageHeader As String = ""
-        Public PageFooter As String = ""
-
-        ' Message
-        Public Property Message() As String
-            Get
-                Return CStr(ew_Session("Travel_System_Centralized_Message"))
-            End Get
-            Set(Value As String)
-                Dim sMessage As String = Convert.ToString(ew_Session("Travel_System_Centralized_Message"))
-                ew_AddMessage(sMessage, Value)
-                ew_Session("Travel_System_Centralized_Message") = sMessage
-            End Set
-        End Property
-
-        ' Failure message
-        Public Property FailureMessage() As String
-            Get
-                Return CStr(ew_Session("Travel_System_Centralized_Failure_Message"))
-            End Get
-            Set(Value As String)
-                Dim sMessage As String = Convert.ToString(ew_Session("Travel_System_Centralized_Failure_Message"))
-                ew_AddMessage(sMessage, Value)
-                ew_Session("Travel_System_Centralized_Failure_Message") = sMessage
-            End Set
-        End Property
-
-        ' Success message
-        Public Property SuccessMessage() As String
-            Get
-                Return CStr(ew_Session("Travel_System_Centralized_Success_Message"))
-            End Get
-            Set(Value As String)
-                Dim sMessage As String = Convert.ToString(ew_Session("Travel_System_Centralized_Success_Message"))
-                ew_AddMessage(sMessage, Value)
-                ew_Session("Travel_System_Centralized_Success_Message") = sMessage
-            End Set
-        End Property
-
-        ' Show message
-        Public Sub ShowMessage()
-            Dim sMessage As String = Message
-            Message_Showing(sMessage, "")
-            If ew_NotEmpty(sMessage) Then
-                ew_Write("<p class=""ewMessage"">" & sMessage & "</p>")
-                ew_Session("Travel_System_Centralized_Message") = "" ' Clear message
-            End If
-            Dim sSuccessMessage As String = SuccessMessage
-            Message_Showing(sSuccessMessage, "success")
-            If ew_NotEmpty(sSuccessMessage) Then
-                ew_Write("<p class=""ewSuccessMessage"">" & sSuccessMessage & "</p>")
-                ew_Session("Travel_System_Centralized_Success_Message") = "" ' Clear message
-            End If
-            Dim sFailureMessage As String = FailureMessage
-            Message_Showing(sFailureMessage, "failure")
-            If ew_NotEmpty(sFailureMessage) Then
-                ew_Write("<p class=""ewErrorMessage"">" & sFailureMessage & "</p>")
-                ew_Session("Travel_System_Centralized_Failure_Message") = "" ' Clear message
-            End If
-        End Sub
-
-        ' Page URL
-        Public ReadOnly Property PageUrl() As String
-            Get
-                Dim sUrl As String = ew_CurrentPage() & "?"
-                If CompanyVideosType.UseTokenInUrl Then sUrl = sUrl & "t=" & CompanyVideosType.TableVar & "&" ' Add page token
-                Return sUrl
-            End Get
-        End Property
-
-        ' Show Page Header
-        Public Sub ShowPageHeader()
-            Dim sHeader As String = PageHeader
-            Page_DataRendering(sHeader)
-            If ew_NotEmpty(sHeader) Then ew_Write("<p class=""aspnetmaker"">" & sHeader & "</p>") ' Header exists, display
-        End Sub
-
-        ' Show Page Footer
-        Public Sub ShowPageFooter()
-            Dim sFooter As String = PageFooter
-            Page_DataRendered(sFooter)
-            If ew_NotEmpty(sFooter) Then ew_Write("<p class=""aspnetmaker"">" & sFooter & "</p>") ' Footer exists, display
-        End Sub
-
-        ' Validate page request
-        Public Function IsPageRequest() As Boolean
-            If CompanyVideosType.UseTokenInUrl Then
-                Dim c As Boolean = False
-                If ObjForm IsNot Nothing Then
-                    c = (CompanyVideosType.TableVar = ObjForm.GetValue("t"))
-                End If
-                If ew_Get("t") <> "" Then
-                    c = (CompanyVideosType.TableVar = ew_Get("t"))
-                End If
-                Return c
-            Else
-                Return True
-            End If
-        End Function
-
-        ' ASP.NET page object
-        Public ReadOnly Property AspNetPage() As CompanyVideosTypeadd
-            Get
-                Return CType(m_ParentPage, CompanyVideosTypeadd)
-            End Get
-        End Property
+        Inherits cPage
 
         ' Table object (CompanyVideosType)
         Public Property CompanyVideosType() As cCompanyVideosType
@@ -187,27 +78,14 @@ Partial Public Class CompanyVideosTypeadd
         End Sub
 
         '
-        ' Page initialize
+        ' Page initialize: a user without add right goes to the list
         '
         Sub Page_Init()
-            ' Security
-            Security = New cAdvancedSecurity(Me)
-            If Not Security.IsLoggedIn() Then Security.AutoLogin()
-            If Not Security.IsLoggedIn() Then
-                Security.SaveLastUrl()
-                Page_Terminate("login.aspx")
-            End If
-            Security.TablePermission_Loading()
-            Security.LoadCurrentUserLevel(TableName)
-            Security.TablePermission_Loaded()
-            ' A user without add right is sent back to the list
+            LoadSecurity()
             If Not Security.CanAdd Then
                 Security.SaveLastUrl()
                 Page_Terminate("CompanyVideosTypelist.aspx")
             End If
-            Security.UserID_Loading()
-            If Security.IsLoggedIn() Then Security.LoadUserID()
-            Security.UserID_Loaded()
 
             ' Create form object
             ObjForm = New cFormObj
@@ -217,38 +95,6 @@ Partial Public Class CompanyVideosTypeadd
 
             ' Call Page Load event
             Page_Load()
-        End Sub
-
-        '
-        ' Page terminate
-        '
-        Overloads Sub Dispose() Implements IDisposable.Dispose
-            ' Page Unload event
-            Page_Terminate("")
-        End Sub
-
-        Sub Page_Terminate(ByVal url As String)
-
-            ' Page unload event
-            Page_Unload()
-
-            ' Global page unloaded event (in userfn.vb)
-            ParentPage.Page_Unloaded()
-
-            ' Page Redirecting event
-            Page_Redirecting(url)
-
-            ' Close connection
-            Conn.Dispose()
-
-            ' Close recordsets
-            CompanyVideosType.Dispose()
-
-            ' Go to URL if specified
-            If ew_NotEmpty(url) Then
-                HttpContext.Current.Response.Clear()
-                HttpContext.Current.Response.Redirect(url)
-            End If
         End Sub
 
         '
@@ -428,30 +274,6 @@ Partial Public Class CompanyVideosTypeadd
             If bInsertRow Then CompanyVideosType.Row_Inserted(Nothing, RsNew)
             Return bInsertRow
         End Function
-
-        ' Page Load event
-        Sub Page_Load()
-        End Sub
-
-        ' Page Unload event
-        Sub Page_Unload()
-        End Sub
-
-        ' Page Redirecting event
-        Sub Page_Redirecting(ByRef url As String)
-        End Sub
-
-        ' Message Showing event
-        Sub Message_Showing(ByRef msg As String, ByVal type As String)
-        End Sub
-
-        ' Page Data Rendering event
-        Sub Page_DataRendering(ByRef header As String)
-        End Sub
-
-        ' Page Data Rendered event
-        Sub Page_DataRendered(ByRef footer As String)
-        End Sub
 
         ' Form Custom Validate event
         Function Form_CustomValidate(ByRef CustomError As String) As Boolean
