@@ -136,7 +136,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             ' Page unload event
             Page_Unload()
 
-            ' Global page unloaded event (in userfn.vb)
+            ' Global page unloaded event (AspNetMaker9_Travel_System_Centralized.vb)
             ParentPage.Page_Unloaded()
 
             ' Page Redirecting event
