@@ -704,7 +704,7 @@ Partial Public Class Company_AboutDictionaryedit
                 If ew_NotEmpty(Company_AboutDictionary.AboutID.SessionValue) Then
                     Company_AboutDictionary.AboutID.CurrentValue = Company_AboutDictionary.AboutID.SessionValue
                     If ew_NotEmpty(Company_AboutDictionary.AboutID.CurrentValue) Then
-                        sFilterWrk = "[AboutID] = " & ew_AdjustSql(Company_AboutDictionary.AboutID.CurrentValue) & ""
+                        sFilterWrk = "[AboutID] = @AboutID"
                         sSqlWrk = "SELECT [Title_Unused] FROM [dbo].[Company_About]"
                         sWhereWrk = ""
                         If sFilterWrk <> "" Then
@@ -712,7 +712,7 @@ Partial Public Class Company_AboutDictionaryedit
                             sWhereWrk = sWhereWrk & "(" & sFilterWrk & ")"
                         End If
                         If sWhereWrk <> "" Then sSqlWrk = sSqlWrk & " WHERE " & sWhereWrk
-                        drWrk = Conn.GetTempDataReader(sSqlWrk)
+                        drWrk = Conn.GetTempDataReader(sSqlWrk, New OrderedDictionary From {{"AboutID", Company_AboutDictionary.AboutID.CurrentValue}})
                         If drWrk.Read() Then
                             Company_AboutDictionary.AboutID.ViewValue = drWrk("Title_Unused")
                         Else

@@ -42,6 +42,11 @@ Public Class AboutDictionaryEditTests
         Assert.Contains("<input type=""hidden"" id=""x_AboutID"" name=""x_AboutID"" value=""2"">", page)
         Assert.Contains(">Our vision</div>", page)
         Assert.DoesNotContain("<select id=""x_AboutID""", page)
+
+        ' A key that is not a number is looked up as a value, not read as SQL: no title matches
+        Dim r = Site.SignedIn().Get("Company_AboutDictionaryedit.aspx?DictionaryID=3&showmaster=Company_About&AboutID=abc")
+        Assert.Equal(HttpStatusCode.OK, r.StatusCode)
+        Assert.Contains("<div>abc</div>", Site.Body(r))
     End Sub
 
     <Fact>
