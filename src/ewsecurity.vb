@@ -141,10 +141,8 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return (TablePermission(table) And EW_ALLOW_ADD) <> 0
         End Function
 
-        ' Load the ID of the signed-in user again from [dbo].[Users]
+        ' Load the ID of the signed-in user: SignIn already keeps it in the session
         Public Sub LoadUserID()
-            Dim user As OrderedDictionary = LoadUser(Convert.ToString(ew_Session(EW_SESSION_USER_NAME)))
-            If user IsNot Nothing Then ew_Session(EW_SESSION_USER_ID) = user("UserID")
         End Sub
 
         ' Table Permission Loading event

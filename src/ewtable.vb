@@ -405,7 +405,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
                             v = d
                         End If
                     Case EW_DATATYPE_BOOLEAN
-                        v = ew_SameStr(value, "1") OrElse ew_SameStr(value, "True")
+                        v = (ew_FlagValue(value) = "1")
                     Case EW_DATATYPE_DATE
                         If IsDate(value) Then v = CDate(value)
                     Case Else
