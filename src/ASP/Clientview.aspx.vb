@@ -44,7 +44,7 @@ Namespace ASP
             writer.Write(vbCrLf)
             ' An empty Export value means a normal browser view. The validation script is written
             ' only then, so exported output carries no script.
-            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).Export) Then
+            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(Client.Export) Then
                 ' The two numbers are a byte offset and a length into the string resource read in
                 ' the constructor. The literal line after it is written between two such chunks,
                 ' so its position must not move.
@@ -58,13 +58,13 @@ Namespace ASP
             writer.Write(Language.Phrase("View"))
             writer.Write("&nbsp;")
             writer.Write(Language.Phrase("TblTypeTABLE"))
-            writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).TableCaption)
+            writer.Write(Client.TableCaption)
             writer.Write(vbCrLf & "&nbsp;&nbsp;")
             Client_view.ExportOptions.Render("body")
             writer.Write(vbCrLf & "</p>" & vbCrLf)
             ' Navigation links are left out of exported output. The back link always appears in
             ' the browser view; add, edit and delete each appear only when Security allows them.
-            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).Export) Then
+            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(Client.Export) Then
                 writer.Write(vbCrLf & "<p class=""aspnetmaker"">" & vbCrLf & "<a href=""")
                 writer.Write(Client_view.ListUrl)
                 writer.Write(""">")
@@ -106,7 +106,7 @@ Namespace ASP
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_CompanyID""")
                 ' Every row uses the same table-level RowAttributes, so a change there affects all
                 ' field rows.
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.CompanyID.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -119,7 +119,7 @@ Namespace ASP
             End If
             If Client.RegisteredFromApplicationID.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_RegisteredFromApplicationID""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.RegisteredFromApplicationID.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -132,7 +132,7 @@ Namespace ASP
             End If
             If Client.ClientName.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_ClientName""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.ClientName.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -145,7 +145,7 @@ Namespace ASP
             End If
             If Client.ClientCityID.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_ClientCityID""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.ClientCityID.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -158,7 +158,7 @@ Namespace ASP
             End If
             If Client.ClientMail.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_ClientMail""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.ClientMail.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -182,7 +182,7 @@ Namespace ASP
             End If
             If Client.RegisterDate.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_RegisterDate""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.RegisterDate.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -195,7 +195,7 @@ Namespace ASP
             End If
             If Client.UserID.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_UserID""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.UserID.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -210,7 +210,7 @@ Namespace ASP
             ' field is Visible.
             If Client.UserID_Add.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_UserID_Add""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.UserID_Add.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -223,7 +223,7 @@ Namespace ASP
             End If
             If Client.Date_Add.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_Date_Add""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.Date_Add.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -236,7 +236,7 @@ Namespace ASP
             End If
             If Client.UserID_Edit.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_UserID_Edit""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.UserID_Edit.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -249,7 +249,7 @@ Namespace ASP
             End If
             If Client.Date_Edit.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_Date_Edit""")
-                writer.Write(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(Client.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(Client.Date_Edit.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -264,7 +264,7 @@ Namespace ASP
             Client_view.ShowPageFooter()
             ' The startup script block is written only in the browser view, for the same reason as
             ' the validation script above.
-            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(CType(Client, Global.AspNetMaker9_Travel_System_Centralized.cTable).Export) Then writer.Write(vbCrLf & "<script language=""JavaScript"" type=""text/javascript"">" & vbCrLf & "<!--" & vbCrLf & "// Write your table-specific startup script here" & vbCrLf & "// document.write(""page loaded"");" & vbCrLf & "//-->" & vbCrLf & "</script>" & vbCrLf)
+            If Global.AspNetMaker9_Travel_System_Centralized.ew_Empty(Client.Export) Then writer.Write(vbCrLf & "<script language=""JavaScript"" type=""text/javascript"">" & vbCrLf & "<!--" & vbCrLf & "// Write your table-specific startup script here" & vbCrLf & "// document.write(""page loaded"");" & vbCrLf & "//-->" & vbCrLf & "</script>" & vbCrLf)
         End Sub
 
         <DebuggerNonUserCode()>

@@ -419,9 +419,9 @@ Public Class View_Cus_Country_Activationlist
                         __w.Write("</div>" & vbCrLf & "<a name=""")
                         ' The anchor name is the page object name plus "_row_" plus RowCnt. For
                         ' example, the third row on a page becomes ..._row_3.
-                        __w.Write(View_Cus_Country_Activation_list.PageObjName & "_row_" & CStr(View_Cus_Country_Activation_list.RowCnt))
+                        __w.Write(View_Cus_Country_Activation_list.PageObjName & "_row_" & View_Cus_Country_Activation_list.RowCnt)
                         __w.Write(""" id=""")
-                        __w.Write(View_Cus_Country_Activation_list.PageObjName & "_row_" & CStr(View_Cus_Country_Activation_list.RowCnt))
+                        __w.Write(View_Cus_Country_Activation_list.PageObjName & "_row_" & View_Cus_Country_Activation_list.RowCnt)
                         __w.Write("""></a></td>" & vbCrLf & vbTab)
                     End If
                     ' IsActiveWebsite
